@@ -6,48 +6,48 @@ Imports System.Windows.Forms
 Public Class ArticleLineCollection
     Inherits TigerCollectionBase
 
-    Public Shadows Function Add(ByVal Item As ArticleLine) As Integer
+    Public Shadows Function Add(ByVal Item As Paragraph) As Integer
         ' add item to list
         Return MyBase.Add(Item, Item.ObjectID)
     End Function
 
-    Public Shadows Function Add(ByVal Item As ArticleLine, ByVal Key As Object) As Integer
+    Public Shadows Function Add(ByVal Item As Paragraph, ByVal Key As Object) As Integer
         ' add item to list
         Return MyBase.Add(Item, Key)
     End Function
 
-    Default Public Overloads ReadOnly Property Item(ByVal Key As String) As ArticleLine
+    Default Public Overloads ReadOnly Property Item(ByVal Key As String) As Paragraph
         Get
-            Return CType(MyBase.Item(Key), ArticleLine)
+            Return CType(MyBase.Item(Key), Paragraph)
         End Get
     End Property
 
-    Default Public Overloads ReadOnly Property Item(ByVal Index As Integer) As ArticleLine
+    Default Public Overloads ReadOnly Property Item(ByVal Index As Integer) As Paragraph
         Get
-            Return CType(MyBase.Item(Index), ArticleLine)
+            Return CType(MyBase.Item(Index), Paragraph)
         End Get
     End Property
 
-    Public Shadows Sub Remove(ByVal Item As ArticleLine)
+    Public Shadows Sub Remove(ByVal Item As Paragraph)
         ' remove the item of the list:
         MyBase.Remove(Item)
     End Sub
 
-    Public Overloads Sub Insert(ByVal Key As Object, ByVal Item As ArticleLine)
+    Public Overloads Sub Insert(ByVal Key As Object, ByVal Item As Paragraph)
         MyBase.Insert(CInt(Key), Item)
     End Sub
 
-    Public Overloads Sub Insert(ByVal Index As Integer, ByVal Item As ArticleLine)
+    Public Overloads Sub Insert(ByVal Index As Integer, ByVal Item As Paragraph)
         MyBase.Insert(Index, Item)
     End Sub
 
-    Public Shadows Function Contains(ByVal Item As ArticleLine) As Boolean
+    Public Shadows Function Contains(ByVal Item As Paragraph) As Boolean
         ' true if the collection contains the item
         Return MyBase.contains(Item)
     End Function
 
     Public Sub New()
-        MyBase.New("Name")
+        MyBase.New("ObjectID")
     End Sub
 
     Public Sub New(ByVal KeyMember As String)
@@ -82,6 +82,7 @@ Public Class ArticleLineCollection
 
             para.Style = TX.Selection.FormattingStyle
             para.Page = TX.InputPosition.Page
+            Add(para)
             index = find + 1
 
         End While

@@ -18,14 +18,14 @@ Public Class ParagraphCollection
 
 #Region "Constructors"
     Public Sub New()
-        MyBase.New("Name")
+        MyBase.New("ObjectID")
     End Sub
 
     ''' <summary>
     ''' Builds the paragraph list at once, so the control must not be Nothing.
     ''' </summary>
     Public Sub New(ByVal txcontrol As TXTextControl.TextControl)
-        MyBase.New("Name")
+        MyBase.New("ObjectID")
         TX = txcontrol
         LoadParagraphs()
     End Sub

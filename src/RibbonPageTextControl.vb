@@ -56,7 +56,7 @@ Public Class RibbonPageTextControl
         Me.RbnPage.Groups.AddRange(New DevExpress.XtraBars.Ribbon.RibbonPageGroup() {Me.RbnGroup})
         Me.RbnPage.KeyTip = ""
         Me.RbnPage.Name = Guid.NewGuid.ToString
-        Me.RbnPage.Text = "Rewrite"
+        If Me.RbnPage.Text = "" Then Me.RbnPage.Text = "Rewrite"
         Me.RbnPage.Tag = Me.uiTextBox
         '
         'rbnGroup1

@@ -6,6 +6,7 @@ Public Class frmArticle
 
 #Region " Windows Form Designer generated code "
         Private dpiX, dpiY As Single
+        Public Event Close_Form(ByVal sender As Object)
         Public Sub New()
             MyBase.New()
 
@@ -48,6 +49,10 @@ Public Class frmArticle
             dpiY = gr.DpiY  ' Y-Resolution
         End Sub
 
+
+        Private Sub frmArticle_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+            RaiseEvent Close_Form(Me)
+        End Sub
 
         Private Sub frmArticle_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
             ' If Open returns False there is nothing to edit, so the window closes.

@@ -1,5 +1,5 @@
 Public Class frmContainer
-    Private WithEvents frm As New TigerArticleRewriter.frmMain
+    Private WithEvents frm As New TigerArticleRewriter.frmArticle
 
     Public Sub New()
         ' This call is required by the Windows Form Designer.

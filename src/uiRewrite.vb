@@ -188,7 +188,7 @@ Public Class uiRewrite
         Select Case ParagraphCount
             Case 0
                 btnPrevious.Enabled = False
-                btnNext.Enabled = True
+                btnNext.Enabled = Paragraphs.Count > 1
             Case Paragraphs.Count - 1
                 btnNext.Enabled = False
                 btnPrevious.Enabled = True

@@ -5,5 +5,10 @@ Option Explicit On
 Namespace My
 
     Partial Friend Class MyApplication
+
+        <Global.System.Diagnostics.DebuggerStepThroughAttribute()> _
+        Protected Overrides Sub OnCreateMainForm()
+            Me.MainForm = Global.TigerArticleRewriter.frmContainer
+        End Sub
     End Class
 End Namespace
