@@ -87,7 +87,7 @@ Partial Class dlgHyperLink
         Me.MinimizeBox = False
         Me.Name = "dlgHyperLink"
         Me.ShowInTaskbar = False
-        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "Hyperlink"
         Me.ResumeLayout(False)
 

@@ -27,6 +27,11 @@ Namespace Global.C1.Win.C1Spell
         Private Shared ReadOnly Dict As New Lazy(Of HashSet(Of String))(Function() New HashSet(Of String)(
             If(IO.File.Exists("/usr/share/dict/words"), IO.File.ReadAllLines("/usr/share/dict/words"), {})))
 
+        Public Sub New()
+            ' Mono's blinking can end with the icon hidden while the user types.
+            BlinkStyle = ErrorBlinkStyle.NeverBlink
+        End Sub
+
         Public Event BadWord(sender As Object, e As BadWordEventArgs)
         Public Event DialogAction(sender As Object, e As DialogActionEventArgs)
         Public Event Changed As EventHandler

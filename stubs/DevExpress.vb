@@ -81,8 +81,13 @@ Namespace Global.DevExpress.XtraEditors
         End Function
     End Class
 
+    ''' <summary>A label that sizes itself to its text.</summary>
     Public Class LabelControl
         Inherits Label
+
+        Public Sub New()
+            AutoSize = True
+        End Sub
     End Class
 
     Public Class SimpleButton
@@ -253,9 +258,9 @@ Namespace Global.DevExpress.XtraBars.Ribbon
     Public Class RibbonPageGroup
         Inherits Component
 
-        Friend ReadOnly Box As New GroupBox With {.AutoSize = True, .AutoSizeMode = AutoSizeMode.GrowAndShrink, .Padding = New Padding(3, 6, 3, 3)}
-        Private ReadOnly Flow As New FlowLayoutPanel With {.AutoSize = True, .Dock = DockStyle.Fill, .WrapContents = False}
-        Public ReadOnly Property ItemLinks As New RibbonItemLinks(Flow)
+        Friend ReadOnly Box As New GroupBox With {.Size = New Size(20, 90)}
+        Private ReadOnly Flow As New FlowLayoutPanel With {.Dock = DockStyle.Fill, .WrapContents = False}
+        Public ReadOnly Property ItemLinks As New RibbonItemLinks(Box, Flow)
         Public Property Name As String = ""
         Public Property KeyTip As String = ""
 
@@ -274,14 +279,18 @@ Namespace Global.DevExpress.XtraBars.Ribbon
     End Class
 
     Public Class RibbonItemLinks
+        Private ReadOnly Box As GroupBox
         Private ReadOnly Flow As FlowLayoutPanel
 
-        Friend Sub New(ByVal flow As FlowLayoutPanel)
+        Friend Sub New(ByVal box As GroupBox, ByVal flow As FlowLayoutPanel)
+            Me.Box = box
             Me.Flow = flow
         End Sub
 
+        ''' <summary>Adds a link to the item and widens the group to show all its links.</summary>
         Public Sub Add(ByVal item As DevExpress.XtraBars.BarItem)
             Flow.Controls.Add(item.CreateLink())
+            Box.Width = Flow.GetPreferredSize(Size.Empty).Width + 10
         End Sub
     End Class
 

@@ -190,7 +190,7 @@ Public Class JobTests
                 ui.btnNext.PerformClick()
                 Dim document = RewritePage(window, 1)
                 Dim path = TempFile("rewrite.htm")
-                ChooseFile("Save As", path, "HTML")
+                ChooseFile("Save As", path, "HTMLFormat")
                 Click(window, "Save As")
                 Assert.Contains("A <a href=""http://fox.example/"">fox</a> &amp; a hen.", File.ReadAllText(path))
                 Assert.StartsWith("A fox & a hen." & vbLf, document.TextControl1.Text)
