@@ -34,6 +34,14 @@ Public Class JobTests
         Return window.UiRewrite1.pnlRewrite.Controls.OfType(Of RichTextBox).ToArray()
     End Function
 
+    ''' <summary>Writes text as the first paragraph's rewrite, with the Keyword fox and its Link, and presses Next.</summary>
+    Friend Shared Sub RewriteFirst(ByVal window As frmArticle, ByVal text As String)
+        window.UiRewrite1.txtKeyword.Text = "fox"
+        window.UiRewrite1.txtLink.Text = "http://fox.example/"
+        Boxes(window)(0).Text = text
+        window.UiRewrite1.btnNext.PerformClick()
+    End Sub
+
     Private Shared Function Statistic(ByVal name As String) As String
         Return OpenForm("Statistics").Controls(name).Text
     End Function
@@ -183,11 +191,7 @@ Public Class JobTests
     <Fact> Public Sub SaveAs_WritesTheChosenFormatAndReloadsIt()
         Run(Sub()
                 Dim window = ShowArticle(Article)
-                Dim ui = window.UiRewrite1
-                ui.txtKeyword.Text = "fox"
-                ui.txtLink.Text = "http://fox.example/"
-                Boxes(window)(0).Text = "A fox & a hen."
-                ui.btnNext.PerformClick()
+                RewriteFirst(window, "A fox & a hen.")
                 Dim document = RewritePage(window, 1)
                 Dim path = TempFile("rewrite.htm")
                 ChooseFile("Save As", path, "HTMLFormat")
@@ -222,10 +226,7 @@ Public Class JobTests
     <Fact> Public Sub Statistics_CountsTheRewriteWithItsKeyword()
         Run(Sub()
                 Dim window = ShowArticle(Article)
-                window.UiRewrite1.txtKeyword.Text = "fox"
-                window.UiRewrite1.txtLink.Text = "http://fox.example/"
-                Boxes(window)(0).Text = "One fox, two fox."
-                window.UiRewrite1.btnNext.PerformClick()
+                RewriteFirst(window, "One fox, two fox.")
                 window.UiRewrite1.txtKeyword.Text = ""
                 RewritePage(window, 1)
                 Click(window, "Statistics")
