@@ -53,7 +53,7 @@ Partial Class uiRewrite
         Me.PanelControl1.Dock = System.Windows.Forms.DockStyle.Left
         Me.PanelControl1.Location = New System.Drawing.Point(0, 0)
         Me.PanelControl1.Name = "PanelControl1"
-        Me.PanelControl1.Size = New System.Drawing.Size(420, 530)
+        Me.PanelControl1.Size = New System.Drawing.Size(360, 530)
         Me.PanelControl1.TabIndex = 0
         '
         'txtOriginal
@@ -82,7 +82,7 @@ Partial Class uiRewrite
         'SplitterControl1
         '
         Me.SplitterControl1.Dock = System.Windows.Forms.DockStyle.Left
-        Me.SplitterControl1.Location = New System.Drawing.Point(420, 0)
+        Me.SplitterControl1.Location = New System.Drawing.Point(360, 0)
         Me.SplitterControl1.Name = "SplitterControl1"
         Me.SplitterControl1.Size = New System.Drawing.Size(5, 530)
         Me.SplitterControl1.TabStop = False
@@ -92,9 +92,9 @@ Partial Class uiRewrite
         Me.pnlCurrentLine.Controls.Add(Me.GroupControl1)
         Me.pnlCurrentLine.Controls.Add(Me.GroupControl2)
         Me.pnlCurrentLine.Dock = System.Windows.Forms.DockStyle.Top
-        Me.pnlCurrentLine.Location = New System.Drawing.Point(425, 0)
+        Me.pnlCurrentLine.Location = New System.Drawing.Point(365, 0)
         Me.pnlCurrentLine.Name = "pnlCurrentLine"
-        Me.pnlCurrentLine.Size = New System.Drawing.Size(475, 150)
+        Me.pnlCurrentLine.Size = New System.Drawing.Size(535, 150)
         Me.pnlCurrentLine.TabIndex = 1
         '
         'GroupControl1
@@ -122,7 +122,7 @@ Partial Class uiRewrite
         Me.GroupControl2.Controls.Add(Me.btnNext)
         Me.GroupControl2.Dock = System.Windows.Forms.DockStyle.Right
         Me.GroupControl2.Name = "GroupControl2"
-        Me.GroupControl2.Size = New System.Drawing.Size(260, 150)
+        Me.GroupControl2.Size = New System.Drawing.Size(235, 150)
         Me.GroupControl2.TabIndex = 1
         Me.GroupControl2.Text = "Keyword"
         '
@@ -137,7 +137,7 @@ Partial Class uiRewrite
         '
         Me.txtKeyword.Location = New System.Drawing.Point(65, 25)
         Me.txtKeyword.Name = "txtKeyword"
-        Me.txtKeyword.Size = New System.Drawing.Size(180, 20)
+        Me.txtKeyword.Size = New System.Drawing.Size(160, 20)
         Me.txtKeyword.TabIndex = 0
         '
         'LabelControl2
@@ -151,39 +151,39 @@ Partial Class uiRewrite
         '
         Me.txtLink.Location = New System.Drawing.Point(65, 57)
         Me.txtLink.Name = "txtLink"
-        Me.txtLink.Size = New System.Drawing.Size(180, 20)
+        Me.txtLink.Size = New System.Drawing.Size(160, 20)
         Me.txtLink.TabIndex = 1
         '
         'btnPrevious
         '
         Me.btnPrevious.Location = New System.Drawing.Point(65, 95)
         Me.btnPrevious.Name = "btnPrevious"
-        Me.btnPrevious.Size = New System.Drawing.Size(85, 30)
+        Me.btnPrevious.Size = New System.Drawing.Size(75, 30)
         Me.btnPrevious.TabIndex = 2
         Me.btnPrevious.Text = "Previous"
         '
         'btnNext
         '
-        Me.btnNext.Location = New System.Drawing.Point(160, 95)
+        Me.btnNext.Location = New System.Drawing.Point(150, 95)
         Me.btnNext.Name = "btnNext"
-        Me.btnNext.Size = New System.Drawing.Size(85, 30)
+        Me.btnNext.Size = New System.Drawing.Size(75, 30)
         Me.btnNext.TabIndex = 3
         Me.btnNext.Text = "Next"
         '
         'SplitterControl2
         '
         Me.SplitterControl2.Dock = System.Windows.Forms.DockStyle.Top
-        Me.SplitterControl2.Location = New System.Drawing.Point(425, 150)
+        Me.SplitterControl2.Location = New System.Drawing.Point(365, 150)
         Me.SplitterControl2.Name = "SplitterControl2"
-        Me.SplitterControl2.Size = New System.Drawing.Size(475, 5)
+        Me.SplitterControl2.Size = New System.Drawing.Size(535, 5)
         Me.SplitterControl2.TabStop = False
         '
         'pnlRewrite
         '
         Me.pnlRewrite.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.pnlRewrite.Location = New System.Drawing.Point(425, 155)
+        Me.pnlRewrite.Location = New System.Drawing.Point(365, 155)
         Me.pnlRewrite.Name = "pnlRewrite"
-        Me.pnlRewrite.Size = New System.Drawing.Size(475, 375)
+        Me.pnlRewrite.Size = New System.Drawing.Size(535, 375)
         Me.pnlRewrite.TabIndex = 2
         '
         'uiRewrite
