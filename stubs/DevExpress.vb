@@ -203,7 +203,6 @@ Namespace Global.DevExpress.XtraBars
 
         Private m_EditValue As Object
         Public Property Edit As DevExpress.XtraEditors.Repository.RepositoryItem
-        Public Property Width As Integer = 160
 
         Public Property EditValue As Object
             Get
@@ -218,7 +217,7 @@ Namespace Global.DevExpress.XtraBars
         End Property
 
         Protected Overrides Function NewLinkControl() As Control
-            Return New PictureBox With {.Size = New Size(Width, 60), .SizeMode = PictureBoxSizeMode.Zoom, .Image = TryCast(m_EditValue, Image)}
+            Return New PictureBox With {.Size = New Size(160, 60), .SizeMode = PictureBoxSizeMode.Zoom, .Image = TryCast(m_EditValue, Image)}
         End Function
     End Class
 End Namespace
@@ -333,16 +332,16 @@ Namespace Global.DevExpress.XtraBars.Ribbon
         End Property
     End Class
 
+    ''' <summary>The pages as the ribbon's tabs; each tab carries its page in its Tag.</summary>
     Public Class RibbonPageCollection
         Private ReadOnly Tabs As TabControl
-        Private ReadOnly Pages As New List(Of RibbonPage)
 
         Friend Sub New(ByVal tabs As TabControl)
             Me.Tabs = tabs
         End Sub
 
         Public Sub Add(ByVal page As RibbonPage)
-            Pages.Add(page)
+            page.Tab.Tag = page
             Tabs.TabPages.Add(page.Tab)
         End Sub
 
@@ -354,19 +353,15 @@ Namespace Global.DevExpress.XtraBars.Ribbon
 
         Default Public ReadOnly Property Item(ByVal index As Integer) As RibbonPage
             Get
-                Return Pages(index)
+                Return CType(Tabs.TabPages(index).Tag, RibbonPage)
             End Get
         End Property
 
         Public ReadOnly Property Count As Integer
             Get
-                Return Pages.Count
+                Return Tabs.TabPages.Count
             End Get
         End Property
-
-        Friend Function PageOf(ByVal tab As TabPage) As RibbonPage
-            Return Pages.Find(Function(p) p.Tab Is tab)
-        End Function
     End Class
 
     ''' <summary>The ribbon: the application icon beside a tab for each page.</summary>
@@ -388,7 +383,7 @@ Namespace Global.DevExpress.XtraBars.Ribbon
 
         Public Property SelectedPage As RibbonPage
             Get
-                Return Pages.PageOf(Tabs.SelectedTab)
+                Return If(Tabs.SelectedTab Is Nothing, Nothing, CType(Tabs.SelectedTab.Tag, RibbonPage))
             End Get
             Set(ByVal value As RibbonPage)
                 Tabs.SelectedTab = value.Tab

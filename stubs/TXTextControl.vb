@@ -204,7 +204,8 @@ Namespace Global.TXTextControl
         Private Const Twips = 15, NP = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
         Private Const Plain = StreamType.PlainText Or StreamType.PlainAnsiText Or StreamType.CascadingStyleSheet
         Private Shared ReadOnly IsMono As Boolean = Type.GetType("Mono.Runtime") IsNot Nothing
-        Private Shared ReadOnly Ansi As Encoding = If(Encoding.Default.CodePage = 65001, Encoding.GetEncoding(28591), Encoding.Default)
+        Private Shared ReadOnly Latin1 As Encoding = Encoding.GetEncoding(28591)
+        Private Shared ReadOnly Ansi As Encoding = If(Encoding.Default.CodePage = 65001, Latin1, Encoding.Default)
         Private Shared ReadOnly Exts() As String = {"rtf", "doc", "htm;html", "txt", "txt", "tx", "tx", "xml", "css", "pdf"}
 
         Public Property PageMargins As New PageMargins()
@@ -490,7 +491,7 @@ Namespace Global.TXTextControl
                     IO.File.WriteAllText(file, String.Format(Globalization.CultureInfo.InvariantCulture, "body {{ font-family: '{0}'; font-size: {1}pt; color: #{2:X2}{3:X2}{4:X2}; }}{5}p {{ margin: 0; }}{5}a {{ color: blue; }}{5}",
                         Font.Name, Font.SizeInPoints, c.R, c.G, c.B, vbCrLf))
                 Case StreamType.AdobePDF : IO.File.WriteAllBytes(file, ToPdf())
-                Case Else : IO.File.WriteAllText(file, RtfOut(), Encoding.GetEncoding(28591))
+                Case Else : IO.File.WriteAllText(file, RtfOut(), Latin1)
             End Select
             settings.SavedFile = file
             settings.SavedStreamType = t
@@ -552,7 +553,7 @@ Namespace Global.TXTextControl
             Dim xref = pdf.Length
             pdf.Append("xref" & vbLf & "0 " & objs.Count + 1 & vbLf & "0000000000 65535 f " & vbLf & String.Concat(offs.Select(Function(o) o.ToString("D10") & " 00000 n " & vbLf)))
             pdf.Append("trailer" & vbLf & "<< /Size " & objs.Count + 1 & " /Root 1 0 R >>" & vbLf & "startxref" & vbLf & xref & vbLf & "%%EOF" & vbLf)
-            Return Encoding.GetEncoding(28591).GetBytes(pdf.ToString())
+            Return Latin1.GetBytes(pdf.ToString())
         End Function
 
         ' A print preview of the text, page by page within PageSize and PageMargins.
