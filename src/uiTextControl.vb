@@ -155,7 +155,7 @@ Public Class uiTextControl
             i = TextControl1.Find(SpellChecker.CheckWord, startpos, FindOptions.NoMessageBox)
             While i <> -1
                 TextControl1.Selection.Text = SpellChecker.DialogChangedWord
-                startpos += TextControl1.Selection.Length
+                startpos = i + SpellChecker.DialogChangedWord.Length
                 i = TextControl1.Find(SpellChecker.CheckWord, startpos, FindOptions.NoMessageBox)
             End While
 

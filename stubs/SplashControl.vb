@@ -30,9 +30,10 @@ Namespace Global.Syncfusion.Windows.Forms.Tools
             Dim splash As New Form With {.FormBorderStyle = FormBorderStyle.None, .StartPosition = FormStartPosition.CenterScreen,
                 .ShowInTaskbar = False, .TopMost = True, .ClientSize = SplashImage.Size, .BackgroundImage = SplashImage, .Icon = FormIcon}
             Dim timer As New Timer With {.Interval = 3000}
+            ' Disposed, not closed: Mono ignores Close while a modal dialog (the open dialog) is up.
             AddHandler timer.Tick, Sub()
                                        timer.Dispose()
-                                       splash.Close()
+                                       splash.Dispose()
                                    End Sub
             splash.Show()
             timer.Start()

@@ -303,12 +303,14 @@ Namespace Global.TXTextControl
             Dim s = SelectionStart, n = SelectionLength
             If Not IsMono OrElse n = 0 Then Return
             Dim doc = GetType(TextBoxBase).GetField("document", NP).GetValue(Me), dt = doc.GetType()
-            Dim a() As Object = {s, Nothing, Nothing, 0}, b() As Object = {s + n, Nothing, Nothing, 0}
+            Dim a() As Object = {s, Nothing, Nothing, 0}, b() As Object = {s + n - 1, Nothing, Nothing, 0}
             dt.GetMethod("CharIndexToLineTag", NP).Invoke(doc, a)
             dt.GetMethod("CharIndexToLineTag", NP).Invoke(doc, b)
             Dim spec = [Enum].ToObject(dt.Assembly.GetType("System.Windows.Forms.FormatSpecified"), 2)
+            ' From the first to the last selected character. Positions are 1-based and the end is
+            ' exclusive, but on a last line other than the first the end is a length.
             dt.GetMethods(NP).First(Function(x) x.Name = "FormatText" AndAlso x.GetParameters().Length = 8).
-                Invoke(doc, {a(1), CInt(a(3)) + 1, b(1), CInt(b(3)) + 1, Nothing, Color.Empty, c, spec})
+                Invoke(doc, {a(1), CInt(a(3)) + 1, b(1), CInt(b(3)) + If(a(1) Is b(1), 2, 1), Nothing, Color.Empty, c, spec})
             For Each nm In {"SetSelectionStart", "SetSelectionEnd"}
                 dt.GetMethod(nm, NP, Nothing, {GetType(Integer), GetType(Boolean)}, Nothing).Invoke(doc, {If(nm.EndsWith("End"), s + n, s), False})
             Next
@@ -335,7 +337,12 @@ Namespace Global.TXTextControl
             SelectedText = ""
             ' Mono puts the last line of pasted RTF before the next line, so the line is split first.
             If IsMono AndAlso tmp.Text.Contains(vbLf) Then SelectedText = vbLf : [Select](s, 0)
-            SelectedRtf = tmp.RtfOut()
+            Try
+                SelectedRtf = tmp.RtfOut()
+            Catch ex As NullReferenceException
+                ' Mono's caret lands past the end of the text when the RTF goes in at its end; the
+                ' text is in, and the caret is set below.
+            End Try
             If MyBase.Text <> want Then Rtf = old : [Select](s, n) : SelectedText = tmp.Text
             HypertextLinks.Items.AddRange(tmp.HypertextLinks.Items)
             [Select](s + tmp.TextLength, 0)

@@ -49,13 +49,21 @@ Public Class JobTests
     <Fact> Public Sub Start_ShowsBrandingSplashAndArticleTab()
         Run(Sub()
                 Dim branding = PrivaRoSystems.Rebrander.Brand.GetCurrentBranding
-                ChooseFile("Open", TempFile("article.rtf", Article))
+                Dim splash = Function() Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.BackgroundImage Is branding.Splashlogo)
+                Dim shown As Form = Nothing
+                ' The open dialog stays up until the splash has gone by itself.
+                Answer("Open", Sub()
+                                   shown = splash()
+                                   WaitFor(Function() splash() Is Nothing)
+                                   ChooseFile("Open", TempFile("article.rtf", Article))
+                               End Sub)
                 Dim container As New frmContainer
                 container.Show()
                 Dim window As frmArticle = container.MdiChildren.OfType(Of frmArticle).Single()
                 WaitFor(Function() window.Text = "article")
                 Assert.StartsWith(branding.SoftwareTitle, container.Text)
-                Assert.Contains(Application.OpenForms.Cast(Of Form), Function(f) f.BackgroundImage Is branding.Splashlogo)
+                Assert.NotNull(shown)
+                Assert.Null(splash())
                 Assert.Equal("article", container.Controls.OfType(Of TabControl).Single().SelectedTab.Text)
                 Assert.Same(branding.SoftwareLogo, window.RibbonControl.ApplicationIcon)
                 Assert.Same(branding.SoftwareLogo, Find(Of PictureBox)(Find(Of TabControl)(window.RibbonControl)).Image)
@@ -207,13 +215,13 @@ Public Class JobTests
                 Dim window = ShowArticle(Article)
                 Dim document = RewritePage(window, 1).TextControl1
                 Dim seen = Messages()
-                document.Text = "The qick brown fox. The qick dog."
+                document.Text = "The tige saw a tige."
                 Answer("Spelling", Sub(dialog)
-                                       Assert.Contains("quick", Find(Of ListBox)(dialog).Items.Cast(Of String))
+                                       Find(Of ListBox)(dialog).SelectedItem = "tiger"
                                        Find(Of Button)(dialog, "Change All").PerformClick()
                                    End Sub)
                 Click(window, "Spell Check")
-                Assert.Equal("The quick brown fox. The quick dog.", document.Text)
+                Assert.Equal("The tiger saw a tiger.", document.Text)
                 document.Text = "A blorf."
                 Press("Spelling", "Cancel")
                 Click(window, "Spell Check")

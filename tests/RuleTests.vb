@@ -1,4 +1,5 @@
 Imports TigerArticleRewriter
+Imports System.Reflection
 Imports TXTextControl
 Imports Tests.JobTests
 
@@ -39,7 +40,7 @@ Public Class RuleTests
         Assert.Same(items(3), list(items(3).ObjectID))
     End Sub
 
-    <Fact> Public Sub FileHandler_OpensByExtensionAndReloadsOnlyWhenTheSavedTypeDiffers()
+    <Fact> Public Sub FileHandler_OpensByExtensionReloadsOnlyWhenTheSavedTypeDiffersAndInsertsAtTheEnd()
         Run(Sub()
                 Dim tx As New TextControl
                 Dim handler As New FileHandler With {.TextControl = tx}
@@ -73,6 +74,13 @@ Public Class RuleTests
                 Assert.Equal(rtf, handler.DocumentFileName)
                 Assert.Equal("uno" & vbLf & "two" & vbLf, tx.Text)
                 Assert.Equal(0, tx.HypertextLinks.Count)
+
+                tx.Select(tx.TextLength, 0)
+                ChooseFile("Open", TempFile("insert.rtf", "{\rtf1 First.\par Second.\par}"))
+                handler.Insert()
+                Assert.Equal("uno" & vbLf & "two" & vbLf & "First." & vbLf & "Second." & vbLf, tx.Text)
+                Assert.Equal(tx.TextLength, tx.SelectionStart)
+                Assert.True(handler.DocumentDirty)
             End Sub)
     End Sub
 
@@ -116,6 +124,39 @@ Public Class RuleTests
                 WaitFor(Function() seen.Count = 1)
                 Assert.Equal({"Article Error: Article does not have anything to rewrite."}, seen)
                 Assert.True(ShowArticle(Nothing).IsDisposed)
+            End Sub)
+    End Sub
+
+    ''' <summary>The characters of tx, line feeds aside, whose run in Mono's document has a light blue background.</summary>
+    Private Shared Function Highlighted(ByVal tx As TextControl) As Integer()
+        Dim flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
+        Dim document As Object = GetType(TextBoxBase).GetField("document", flags).GetValue(tx)
+        Dim value = Function(o As Object, name As String) o.GetType().GetProperty(name, flags).GetValue(o)
+        Return Enumerable.Range(0, tx.TextLength).Where(Function(i)
+                                                            Dim found() As Object = {i, Nothing, Nothing, 0}
+                                                            document.GetType().GetMethod("CharIndexToLineTag", flags).Invoke(document, found)
+                                                            Dim run As Object = found(1).GetType().GetField("tags", flags).GetValue(found(1))
+                                                            While CInt(value(run, "Start")) + CInt(value(run, "Length")) <= CInt(found(3)) + 1
+                                                                run = value(run, "Next")
+                                                            End While
+                                                            Return tx.Text(i) <> vbLf AndAlso CType(value(run, "BackColor"), Color) = Color.LightBlue
+                                                        End Function).ToArray()
+    End Function
+
+    <Fact> Public Sub Highlight_CoversOnlyTheCurrentParagraphAsLinesWrap()
+        Run(Sub()
+                Dim words As String = String.Join(" ", Enumerable.Repeat("one two three four five six seven eight nine ten", 3))
+                Dim ui = ShowArticle("{\rtf1 " & words & ".\par " & words & "!\par " & words & "?\par}").UiRewrite1
+                Dim paragraph = Function(k As Integer) Enumerable.Range(k * (words.Length + 2), words.Length + 1).ToArray()
+                Assert.Equal(paragraph(0), Highlighted(ui.txtOriginal))
+                ui.btnNext.PerformClick()
+                Assert.Equal(paragraph(1), Highlighted(ui.txtOriginal))
+                ui.PanelControl1.Width = 1200
+                Application.DoEvents()
+                Assert.Equal(paragraph(1), Highlighted(ui.txtOriginal))
+                ui.btnNext.PerformClick()
+                ui.btnPrevious.PerformClick()
+                Assert.Equal(paragraph(1), Highlighted(ui.txtOriginal))
             End Sub)
     End Sub
 
