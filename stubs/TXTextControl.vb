@@ -1,9 +1,10 @@
 ' Stand-in for TX Text Control, written for this project from its callers; not the vendor's code.
 ' TextControl is a RichTextBox. Written in another form: MSWord (.doc) and the internal formats
 ' (.tx) as RTF; XMLFormat as <document><p>..</p></document>; AdobePDF as a minimal text-only PDF
-' (Helvetica, a line per paragraph; passwords and permissions are not applied); PlainAnsiText in
-' Latin-1 where the default encoding is UTF-8 (Mono). PageSize and PageMargins are in hundredths
-' of an inch (Letter, 1-inch margins); pages count paragraph ends. Locations are in twips.
+' (Helvetica at the font's size, the laid-out lines; passwords and permissions are not applied);
+' PlainAnsiText in Latin-1 where the default encoding is UTF-8 (Mono). PageSize and PageMargins are
+' in hundredths of an inch (Letter, 1-inch margins); lines and pages are those of the text
+' word-wrapped at the page's text width in the control's font. Locations are in twips.
 Imports System.Drawing.Printing
 Imports System.IO
 Imports System.Net
@@ -224,7 +225,7 @@ Namespace Global.TXTextControl
 
         Public Shadows ReadOnly Property Lines As CountCollection
             Get
-                Return New CountCollection(Text.Count(Function(c) c = ChrW(10)) + 1)
+                Return New CountCollection(Layout().Count)
             End Get
         End Property
 
@@ -273,9 +274,45 @@ Namespace Global.TXTextControl
             Return CType(GetType(TextBoxBase).GetField(hv & "scroll", NP).GetValue(Me), ScrollBar)
         End Function
 
+        Private Function PerPage() As Integer
+            Return Math.Max(1, CInt(Math.Floor((PageSize.Height - PageMargins.Top - PageMargins.Bottom) / Font.GetHeight(100.0F))))
+        End Function
+
         Private Function PageOf(index As Integer) As Integer
-            Dim per = Math.Max(1, CInt(Math.Floor((PageSize.Height - PageMargins.Top - PageMargins.Bottom) / Font.GetHeight(100.0F))))
-            Return Text.Take(index).Count(Function(c) c = ChrW(10)) \ per + 1
+            Dim ls = Layout(), k = 0
+            While k < ls.Count - 1 AndAlso index >= ls(k).Length
+                index -= ls(k).Length
+                k += 1
+            End While
+            Return k \ PerPage() + 1
+        End Function
+
+        ' The text as laid out on the page: each paragraph word-wrapped at the page's text width in the
+        ' control's font, an empty one a line of its own; a paragraph's last line keeps its end.
+        Private Function Layout() As List(Of String)
+            Dim lines As New List(Of String), ps = MyBase.Text.Split(ChrW(10))
+            Using bmp As New Bitmap(1, 1), g = Graphics.FromImage(bmp)
+                Dim w = (PageSize.Width - PageMargins.Left - PageMargins.Right) * g.DpiX / 100
+                Dim fits = Function(t As String) g.MeasureString(t.TrimEnd(), Font, PointF.Empty, StringFormat.GenericTypographic).Width <= w
+                For i = 0 To ps.Length - 1
+                    Dim line = ""
+                    For Each m As Match In Regex.Matches(ps(i), "\S+\s*|\s+")
+                        If line <> "" AndAlso Not fits(line & m.Value) Then lines.Add(line) : line = ""
+                        line &= m.Value
+                        ' A word wider than the page is broken where it stops fitting.
+                        While Not fits(line) AndAlso line.TrimEnd().Length > 1
+                            Dim k = line.TrimEnd().Length - 1
+                            While k > 1 AndAlso Not fits(line.Remove(k))
+                                k -= 1
+                            End While
+                            lines.Add(line.Remove(k))
+                            line = line.Substring(k)
+                        End While
+                    Next
+                    lines.Add(line & If(i < ps.Length - 1, vbLf, ""))
+                Next
+            End Using
+            Return lines
         End Function
 
         ' Case-insensitive; selects and returns the first match at or after start, else -1.
@@ -539,16 +576,18 @@ Namespace Global.TXTextControl
             Return sb.Append(If(ps.Length > 0, "</p>" & vbCrLf, "") & "</body></html>" & vbCrLf).ToString()
         End Function
 
-        ' A minimal PDF 1.4: one Helvetica line per paragraph, as many pages as needed.
+        ' A minimal PDF 1.4: the laid-out lines in Helvetica at the font's size and line height, as
+        ' many pages as needed.
         Private Function ToPdf() As Byte()
-            Dim m = PageMargins, w = PageSize.Width * 72 \ 100, h = PageSize.Height * 72 \ 100, ps = Paragraphs()
-            Dim per = Math.Max(1, (h - (m.Top + m.Bottom) * 72 \ 100) \ 14), pages = Math.Max(1, (ps.Length + per - 1) \ per)
+            Dim m = PageMargins, w = PageSize.Width * 72 \ 100, h = PageSize.Height * 72 \ 100, ps = Layout()
+            Dim per = PerPage(), pages = Math.Max(1, (ps.Count + per - 1) \ per), pt = CInt(Font.SizeInPoints)
+            Dim tf = String.Format(Globalization.CultureInfo.InvariantCulture, "/F1 {0:0.##} Tf {1:0.##} TL ", Font.SizeInPoints, Font.GetHeight(72.0F))
             Dim objs As New List(Of String) From {"<< /Type /Catalog /Pages 2 0 R >>",
                 "<< /Type /Pages /Kids [" & String.Join(" ", Enumerable.Range(0, pages).Select(Function(k) (4 + 2 * k) & " 0 R")) & "] /Count " & pages & " >>",
                 "<< /Type /Font /Subtype /Type1 /BaseFont /Helvetica /Encoding /WinAnsiEncoding >>"}
             For k = 0 To pages - 1
-                Dim c = "BT /F1 11 Tf 14 TL " & m.Left * 72 \ 100 & " " & h - m.Top * 72 \ 100 - 11 & " Td" & vbLf & String.Concat(ps.Skip(k * per).Take(per).Select(Function(p) "(" &
-                    New String(p.Select(Function(ch) If(AscW(ch) > 255, "?"c, If(ch = vbTab, " "c, ch))).ToArray()).Replace("\", "\\").Replace("(", "\(").Replace(")", "\)") & ") Tj T*" & vbLf)) & "ET"
+                Dim c = "BT " & tf & m.Left * 72 \ 100 & " " & h - m.Top * 72 \ 100 - pt & " Td" & vbLf & String.Concat(ps.Skip(k * per).Take(per).Select(Function(p) "(" &
+                    New String(p.TrimEnd(ChrW(10)).Select(Function(ch) If(AscW(ch) > 255, "?"c, If(ch = vbTab, " "c, ch))).ToArray()).Replace("\", "\\").Replace("(", "\(").Replace(")", "\)") & ") Tj T*" & vbLf)) & "ET"
                 objs.Add("<< /Type /Page /Parent 2 0 R /MediaBox [0 0 " & w & " " & h & "] /Resources << /Font << /F1 3 0 R >> >> /Contents " & 5 + 2 * k & " 0 R >>")
                 objs.Add("<< /Length " & c.Length & " >>" & vbLf & "stream" & vbLf & c & vbLf & "endstream")
             Next

@@ -95,6 +95,30 @@ Public Class RuleTests
                 Assert.Equal("3", dialog.txtParagraphs.Text)
                 Assert.Equal("1", dialog.txtKeywordCount.Text)
                 Assert.StartsWith("25.00", dialog.txtKeyword.Text)
+
+                tx.Text = LongParagraph & vbLf & "Short." & vbLf
+                dialog = New dlgStatistics(tx)
+                dialog.GetStats()
+                Assert.Equal("3", dialog.txtParagraphs.Text)
+                Assert.InRange(CInt(dialog.txtLines.Text), 5, 9)
+                Assert.Equal("1", dialog.txtPages.Text)
+            End Sub)
+    End Sub
+
+    Private Shared ReadOnly LongParagraph As String = String.Join(" ", Enumerable.Repeat("a long paragraph", 30))
+
+    <Fact> Public Sub SavePDF_WritesTheLinesAsLaidOutOnThePage()
+        Run(Sub()
+                Dim tx As New TextControl With {.Text = LongParagraph & vbLf & "Short."}
+                Dim handler As New FileHandler With {.TextControl = tx}
+                Dim path As String = TempFile("long.pdf")
+                ChooseFile("Save As", path, "AdobePDF")
+                handler.SavePDF()
+                Dim shown As List(Of String) = Text.RegularExpressions.Regex.Matches(File.ReadAllText(path), "\((.*)\) Tj").Cast(Of Text.RegularExpressions.Match).Select(Function(m) m.Groups(1).Value).ToList()
+                Assert.InRange(shown.Count, 4, 8)
+                Assert.Equal(tx.Lines.Count, shown.Count)
+                Assert.Equal(LongParagraph & "Short.", String.Concat(shown))
+                Assert.Equal("", handler.DocumentFileName)
             End Sub)
     End Sub
 
