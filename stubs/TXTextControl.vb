@@ -208,6 +208,7 @@ Namespace Global.TXTextControl
         Private Shared ReadOnly Latin1 As Encoding = Encoding.GetEncoding(28591)
         Private Shared ReadOnly Ansi As Encoding = If(Encoding.Default.CodePage = 65001, Latin1, Encoding.Default)
         Private Shared ReadOnly Exts() As String = {"rtf", "doc", "htm;html", "txt", "txt", "tx", "tx", "xml", "css", "pdf"}
+        Private laidOut As Tuple(Of String, List(Of String))
 
         Public Property PageMargins As New PageMargins()
         Public Property PageSize As New PageSize()
@@ -288,8 +289,11 @@ Namespace Global.TXTextControl
         End Function
 
         ' The text as laid out on the page: each paragraph word-wrapped at the page's text width in the
-        ' control's font, an empty one a line of its own; a paragraph's last line keeps its end.
+        ' control's font, an empty one a line of its own; a paragraph's last line keeps its end. Kept
+        ' until the text, font or page width changes, since a page is asked for each paragraph.
         Private Function Layout() As List(Of String)
+            Dim key = String.Join(vbNullChar, Font, Font.Style, PageSize.Width, PageMargins.Left, PageMargins.Right, MyBase.Text)
+            If laidOut IsNot Nothing AndAlso laidOut.Item1 = key Then Return laidOut.Item2
             Dim lines As New List(Of String), ps = MyBase.Text.Split(ChrW(10))
             Using bmp As New Bitmap(1, 1), g = Graphics.FromImage(bmp)
                 Dim w = (PageSize.Width - PageMargins.Left - PageMargins.Right) * g.DpiX / 100
@@ -312,6 +316,7 @@ Namespace Global.TXTextControl
                     lines.Add(line & If(i < ps.Length - 1, vbLf, ""))
                 Next
             End Using
+            laidOut = Tuple.Create(key, lines)
             Return lines
         End Function
 
