@@ -206,6 +206,7 @@ Public MustInherit Class TigerCollectionBase
 
     Protected Overrides Sub OnClearComplete()
         MyBase.OnClearComplete()
+        keys.Clear()
 
         'reset binding if necessary
         If Not (boundgrid Is Nothing) Then

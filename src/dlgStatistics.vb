@@ -71,8 +71,8 @@ Public Class dlgStatistics
             Do
                 nFindPosition = tx.Find(Keyword, nTextPosition, CType(16, FindOptions))
                 If nFindPosition = -1 Then Exit Do
-                ' A hit exactly at the search start, other than at 0, ends the count.
-                If nFindPosition = nTextPosition And nFindPosition > 0 Then
+                ' A hit before the search start ends the count.
+                If nFindPosition < nTextPosition Then
                     Exit Do
                 Else
                     nCount += 1

@@ -14,11 +14,12 @@ Public Class uiTextControl
             Return TextControl1
         End Get
         Set(ByVal Value As TXTextControl.TextControl)
-            ' A control assigned here is reattached to this control's rulers and button bar.
+            ' A control assigned here is reattached to this control's rulers, button bar and file handler.
             TextControl1 = Value
             TextControl1.RulerBar = TopRulerBar
             TextControl1.VerticalRulerBar = LeftRulerBar
             TextControl1.ButtonBar = ButtonBar1
+            filehandler1.TextControl = TextControl1
         End Set
     End Property
 
@@ -35,8 +36,7 @@ Public Class uiTextControl
         TextControl1.RulerBar = TopRulerBar
         TextControl1.VerticalRulerBar = LeftRulerBar
         TextControl1.ButtonBar = ButtonBar1
-        ' The file handler used by SaveAs gets its control only here, and the TxControl setter
-        ' does not pass it on.
+        ' The file handler used by SaveAs gets its control here, and again from the TxControl setter.
         filehandler1.TextControl = TextControl1
 
     End Sub
@@ -62,13 +62,12 @@ Public Class uiTextControl
             TextControl1.Load(str, TXTextControl.StringStreamType.RichTextFormat)
             If linktext <> "" And linkurl <> "" Then
                 Do
-                    ' The search stops when Find returns -1, or when a match begins exactly at
-                    ' startpos and is not at position 0.
+                    ' The search stops when Find returns -1, or when a match begins before startpos.
                     i = TextControl1.Find(linktext, startpos, FindOptions.NoMessageBox)
                     If i = -1 Then
                         Exit Do
                     Else
-                        If (i = startpos And i > 0) Then
+                        If (i < startpos) Then
                             Exit Do
                         End If
                         ' The matched word is selected and emptied, and the link carrying the same

@@ -207,6 +207,11 @@ Public Class JobTests
                 Assert.Contains("A <a href=""http://fox.example/"">fox</a> &amp; a hen.", File.ReadAllText(path))
                 Assert.StartsWith("A fox & a hen." & vbLf, document.TextControl1.Text)
                 Assert.Equal(1, document.TextControl1.HypertextLinks.Count)
+                document.TxControl = New TXTextControl.TextControl With {.Text = "Another rewrite."}
+                path = TempFile("another.txt")
+                ChooseFile("Save As", path, "PlainText")
+                Click(window, "Save As")
+                Assert.Equal("Another rewrite.", File.ReadAllText(path).Trim())
             End Sub)
     End Sub
 

@@ -38,6 +38,9 @@ Public Class RuleTests
         list.RemoveAt(items(0).ObjectID)
         Assert.Same(items(2), list(items(2).ObjectID))
         Assert.Same(items(3), list(items(3).ObjectID))
+        list.Clear()
+        list.Add(items(2))
+        Assert.Same(items(2), list(items(2).ObjectID))
     End Sub
 
     <Fact> Public Sub FileHandler_OpensByExtensionReloadsOnlyWhenTheSavedTypeDiffersAndInsertsAtTheEnd()
@@ -84,7 +87,7 @@ Public Class RuleTests
             End Sub)
     End Sub
 
-    <Fact> Public Sub Statistics_CountsWordsCharactersAndStopsAtAHitOnTheSearchStart()
+    <Fact> Public Sub Statistics_CountsWordsCharactersAndAdjacentKeywords()
         Run(Sub()
                 Dim tx As New TextControl With {.Text = "foxfox fox" & vbLf & "a" & vbTab & "b  c" & vbLf}
                 Dim dialog As New dlgStatistics(tx) With {.Keyword = "fox"}
@@ -93,8 +96,8 @@ Public Class RuleTests
                 Assert.Equal("16", dialog.txtCharacterSpaces.Text)
                 Assert.Equal("13", dialog.txtCharactersNoSpaces.Text)
                 Assert.Equal("3", dialog.txtParagraphs.Text)
-                Assert.Equal("1", dialog.txtKeywordCount.Text)
-                Assert.StartsWith("25.00", dialog.txtKeyword.Text)
+                Assert.Equal("3", dialog.txtKeywordCount.Text)
+                Assert.StartsWith("75.00", dialog.txtKeyword.Text)
 
                 tx.Text = LongParagraph & vbLf & "Short." & vbLf
                 dialog = New dlgStatistics(tx)
