@@ -62,7 +62,7 @@ Public Class ArticleLineCollection
 
         While True
 
-            find = TX.Find(vbLf, index, CType(16, TXTextControl.FindOptions))
+            find = TX.Find(vbLf, index, TXTextControl.FindOptions.NoMessageBox)
 
             If (find = -1) Then
                 Exit While

@@ -101,7 +101,7 @@ Public Class ParagraphCollection
         Dim ends As Integer
         Dim order As Integer = 0
         Do Until ends = -1
-            ends = TX.Find(Chr(10), strt, 16)
+            ends = TX.Find(Chr(10), strt, TXTextControl.FindOptions.NoMessageBox)
             If ends = -1 Then Exit Do
 
             Dim temppar As New Paragraph

@@ -69,7 +69,7 @@ Public Class dlgStatistics
         ' On any error the message is shown and the function returns 0.
         Try
             Do
-                nFindPosition = tx.Find(Keyword, nTextPosition, CType(16, FindOptions))
+                nFindPosition = tx.Find(Keyword, nTextPosition, FindOptions.NoMessageBox)
                 If nFindPosition = -1 Then Exit Do
                 ' A hit before the search start ends the count.
                 If nFindPosition < nTextPosition Then
