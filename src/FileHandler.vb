@@ -10,12 +10,12 @@ Public Class FileHandler
     ''' Dialog filters. In XML mode a document saves only as XML, exports to every other format and
     ''' inserts only plain text.
     ''' </summary>
-    Private Const DefaultExportTypes As StreamType = CType(StreamType.CascadingStyleSheet Or StreamType.AdobePDF, StreamType)
-    Private Const DefaultSaveTypes As StreamType = CType(StreamType.RichTextFormat Or StreamType.MSWord Or StreamType.HTMLFormat Or StreamType.PlainText Or StreamType.InternalUnicodeFormat Or StreamType.PlainAnsiText Or StreamType.InternalFormat, StreamType)
-    Private Const DefaultInsertTypes As StreamType = CType(StreamType.RichTextFormat Or StreamType.MSWord Or StreamType.HTMLFormat Or StreamType.PlainText Or StreamType.InternalUnicodeFormat Or StreamType.PlainAnsiText Or StreamType.InternalFormat, StreamType)
-    Private Const XMLModeSaveTypes As StreamType = CType(StreamType.XMLFormat, StreamType)
-    Private Const XMLModeExportTypes As StreamType = CType(StreamType.RichTextFormat Or StreamType.AdobePDF Or StreamType.MSWord Or StreamType.HTMLFormat Or StreamType.PlainText Or StreamType.InternalUnicodeFormat Or StreamType.PlainAnsiText Or StreamType.InternalFormat Or StreamType.CascadingStyleSheet, StreamType)
-    Private Const XMLModeInsertTypes As StreamType = CType(StreamType.PlainText Or StreamType.PlainAnsiText, StreamType)
+    Private Const DefaultExportTypes As StreamType = StreamType.CascadingStyleSheet Or StreamType.AdobePDF
+    Private Const DefaultSaveTypes As StreamType = StreamType.RichTextFormat Or StreamType.MSWord Or StreamType.HTMLFormat Or StreamType.PlainText Or StreamType.InternalUnicodeFormat Or StreamType.PlainAnsiText Or StreamType.InternalFormat
+    Private Const DefaultInsertTypes As StreamType = StreamType.RichTextFormat Or StreamType.MSWord Or StreamType.HTMLFormat Or StreamType.PlainText Or StreamType.InternalUnicodeFormat Or StreamType.PlainAnsiText Or StreamType.InternalFormat
+    Private Const XMLModeSaveTypes As StreamType = StreamType.XMLFormat
+    Private Const XMLModeExportTypes As StreamType = StreamType.RichTextFormat Or StreamType.AdobePDF Or StreamType.MSWord Or StreamType.HTMLFormat Or StreamType.PlainText Or StreamType.InternalUnicodeFormat Or StreamType.PlainAnsiText Or StreamType.InternalFormat Or StreamType.CascadingStyleSheet
+    Private Const XMLModeInsertTypes As StreamType = StreamType.PlainText Or StreamType.PlainAnsiText
 
     Private m_DocumentFileName As String = ""
     Private m_DocumentName As String = ""

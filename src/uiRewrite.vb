@@ -67,7 +67,7 @@ Public Class uiRewrite
         Dim newTextbox As New RichTextBox
         newTextbox.DetectUrls = True
         newTextbox.WordWrap = True
-        newTextbox.Font = New System.Drawing.Font("Arial", CType(10, Single))
+        newTextbox.Font = New System.Drawing.Font("Arial", 10)
         newTextbox.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         newTextbox.Anchor = txtCurrentLine.Anchor
         newTextbox.Height = 150

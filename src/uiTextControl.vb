@@ -138,8 +138,8 @@ Public Class uiTextControl
 
 #Region " Spell Checker Events "
     Private Sub SpellChecker_BadWord(ByVal sender As Object, ByVal e As C1.Win.C1Spell.BadWordEventArgs) Handles SpellChecker.BadWord
-        TextControl1.Selection.Start = CType(SpellChecker.SelStart, Integer)
-        TextControl1.Selection.Length = CType(SpellChecker.SelLength, Integer)
+        TextControl1.Selection.Start = SpellChecker.SelStart
+        TextControl1.Selection.Length = SpellChecker.SelLength
     End Sub
 
     Private ChangeAllFlag As Boolean
