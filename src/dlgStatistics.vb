@@ -116,11 +116,11 @@ Public Class dlgStatistics
     End Function
 
     Private Function IsControlChar(ByVal c As Char) As Boolean
-        Return c < Microsoft.VisualBasic.vbSpace
+        Return c < " "c
     End Function
     Private Function IsSpaceRet(ByVal c As Char) As Boolean
         Return c = Microsoft.VisualBasic.vbLf Or c = Microsoft.VisualBasic.vbCr Or _
-        c = Microsoft.VisualBasic.vbSpace
+        c = " "c
     End Function
     ''' <summary>
     ''' A word starts at a non-control character after a space, CR, LF or the text start; tabs join
@@ -128,7 +128,7 @@ Public Class dlgStatistics
     ''' </summary>
     Private Function CountWords() As Integer
         Dim iCount As Integer = 0
-        Dim c As Char = Microsoft.VisualBasic.vbSpace
+        Dim c As Char = " "c
         For i = 0 To m_strData.Length - 1
             If Not IsSpaceRet(m_strData.Chars(i)) And _
                Not IsControlChar(m_strData.Chars(i)) AndAlso _
