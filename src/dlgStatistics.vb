@@ -37,19 +37,19 @@ Public Class dlgStatistics
     End Property
 
     Public Sub GetStats()
-        Dim nTabs As Integer = 0
+        Dim nSpaces As Integer = 0
         Dim nReturns As Integer = 0
         Dim nChars As Integer = 0
         ' The plain-text copy must be taken first; the counting helpers below read only m_strData.
         tx.Save(m_strData, StringStreamType.PlainText)
-        nTabs = CountSpaces()
+        nSpaces = CountSpaces()
         nReturns = CountReturns()
         nChars = tx.TextChars.Count
         Me.txtPages.EditValue = tx.Pages
         Me.txtWords.EditValue = CountWords()
         ' Characters come from TextChars minus line feeds and spaces; e.g. 12 characters with 1
         ' line feed and 2 spaces gives 9.
-        Me.txtCharactersNoSpaces.EditValue = (nChars - nReturns - nTabs)
+        Me.txtCharactersNoSpaces.EditValue = (nChars - nReturns - nSpaces)
         Me.txtCharacterSpaces.EditValue = (nChars - nReturns)
         ' There is one more paragraph than line feeds, so empty text shows 1.
         Me.txtParagraphs.EditValue = nReturns + 1

@@ -42,7 +42,7 @@ Public Class frmArticle
             m = Nothing
         End Sub
 
-        Private Sub frmMain_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint
+        Private Sub frmArticle_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint
             '  Get the resolution of the drawing surface.
             Dim gr As Graphics = e.Graphics
             dpiX = gr.DpiX  ' X-Resolution

@@ -5,7 +5,7 @@ Imports DevExpress.XtraBars
 Imports PrivaRoSystems.Rebrander.SoftwareBrander
 
 ''' <summary>
-''' Steps through Paragraphs one at a time. ParagraphCount is the index of the current paragraph,
+''' Steps through Paragraphs one at a time. ParagraphIndex points at the current paragraph,
 ''' and each rewrite box keeps its own text for every paragraph.
 ''' </summary>
 Public Class uiRewrite
@@ -16,7 +16,7 @@ Public Class uiRewrite
     ''' </summary>
     Private TextControls As Hashtable = New Hashtable()
     Private FileHandler1 As FileHandler
-    Private ParagraphCount As Integer
+    Private ParagraphIndex As Integer
     Private Paragraphs As ParagraphCollection
 
     Public Event TextSaved(ByVal sender As Object)
@@ -33,7 +33,7 @@ Public Class uiRewrite
         InitializeComponent()
 
         ' Add any initialization after the InitializeComponent() call.
-        ParagraphCount = 0
+        ParagraphIndex = 0
         txtOriginal.RulerBar = RulerBar3
         txtOriginal.VerticalRulerBar = RulerBar4
     End Sub
@@ -114,7 +114,7 @@ Public Class uiRewrite
 
     Private Sub Clear()
         pnlRewrite = New DevExpress.XtraLayout.LayoutControl
-        ParagraphCount = 0
+        ParagraphIndex = 0
         TextControls.Clear()
     End Sub
 
@@ -166,26 +166,26 @@ Public Class uiRewrite
 
 #Region "Select Line Subs"
     Private Sub SelectLine()
-        ' ParagraphCount must stay within 0 to Paragraphs.Count - 1. SetButtons disables the
+        ' ParagraphIndex must stay within 0 to Paragraphs.Count - 1. SetButtons disables the
         ' buttons at either end to keep it there.
-        txtCurrentLine.Text = Paragraphs.Item(ParagraphCount).Text
-        txtOriginal.Selection.Start = Paragraphs.Item(ParagraphCount).Start
-        txtOriginal.Selection.Length = Paragraphs(ParagraphCount).Length
+        txtCurrentLine.Text = Paragraphs.Item(ParagraphIndex).Text
+        txtOriginal.Selection.Start = Paragraphs.Item(ParagraphIndex).Start
+        txtOriginal.Selection.Length = Paragraphs(ParagraphIndex).Length
         txtOriginal.Selection.TextBackColor = Color.LightBlue
         txtOriginal.ScrollLocation = New Point(0, txtOriginal.InputPosition.Location.Y - 10000)
     End Sub
     ''' <summary>
-    ''' Must run while ParagraphCount still points at the highlighted paragraph, or the old
+    ''' Must run while ParagraphIndex still points at the highlighted paragraph, or the old
     ''' highlight stays.
     ''' </summary>
     Private Sub UnselectLine()
-        txtOriginal.Selection.Start = Paragraphs.Item(ParagraphCount).Start
-        txtOriginal.Selection.Length = Paragraphs(ParagraphCount).Length
+        txtOriginal.Selection.Start = Paragraphs.Item(ParagraphIndex).Start
+        txtOriginal.Selection.Length = Paragraphs(ParagraphIndex).Length
         txtOriginal.Selection.TextBackColor = Color.White
     End Sub
 
     Private Sub SetButtons()
-        Select Case ParagraphCount
+        Select Case ParagraphIndex
             Case 0
                 btnPrevious.Enabled = False
                 btnNext.Enabled = Paragraphs.Count > 1
@@ -210,7 +210,7 @@ Public Class uiRewrite
                 tempTextbox = temp
                 Paras = temp.Tag
                 ' The rewrite is kept as RTF in the paragraph's Text and loaded back through Rtf.
-                tempTextbox.Rtf = Paras(ParagraphCount).Text
+                tempTextbox.Rtf = Paras(ParagraphIndex).Text
             End If
         Next
 
@@ -236,7 +236,7 @@ Public Class uiRewrite
                 paras = TempTextbox.Tag
                 ' Stores the box's RTF for the current paragraph, then passes the whole collection
                 ' with the keyword and link on.
-                paras(ParagraphCount).Text = TempTextbox.Rtf
+                paras(ParagraphIndex).Text = TempTextbox.Rtf
                 tempTextControl = TextControls.Item(TempTextbox)
                 tempTextControl.UserTextControl.SetText(paras, txtKeyword.Text, txtLink.Text)
             End If
@@ -258,7 +258,7 @@ Public Class uiRewrite
         SpellChecker.CheckTyping(CType(sender, Control))
     End Sub
 
-    Private Sub frmMain_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
+    Private Sub uiRewrite_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
         Dim Graphics1 As Graphics = e.Graphics
         dpiX = Graphics1.DpiX
         dpiY = Graphics1.DpiY
@@ -268,7 +268,7 @@ Public Class uiRewrite
         ' Saving before the index moves writes the rewrites to the paragraph being left and clears
         ' its highlight.
         SaveText()
-        ParagraphCount += 1
+        ParagraphIndex += 1
         SelectLine()
         SetText()
         SetButtons()
@@ -276,7 +276,7 @@ Public Class uiRewrite
 
     Private Sub btnPrevious_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPrevious.Click
         SaveText()
-        ParagraphCount -= 1
+        ParagraphIndex -= 1
         SelectLine()
         SetText()
         SetButtons()
