@@ -50,11 +50,10 @@ Public Class uiRewrite
         Dim TopMost As Integer = 0
         Dim ParagraphCol As ParagraphCollection
         Dim item As DictionaryEntry
-        Dim item2 As New DevExpress.XtraLayout.LayoutControlItem
+        Dim layoutItem As New DevExpress.XtraLayout.LayoutControlItem
         ParagraphCol = New ParagraphCollection
         Dim SourceParagraph As Paragraph
         Dim DestinationParagraph As Paragraph
-        Dim item3 As New DevExpress.XtraLayout.LayoutControlItem
         Dim uiTemp As RibbonPageTextControl
         Dim source As Control
 
@@ -92,20 +91,20 @@ Public Class uiRewrite
         ' Count already includes the new box, so the first box is "Rewrite 1" and the third is
         ' "Rewrite 3".
         uiTemp.RibbonPageText = String.Format("Rewrite {0}", TextControls.Count)
-        item2.SizeConstraintsType = DevExpress.XtraLayout.SizeConstraintsType.Custom
-        item2.TextVisible = False
-        item2.Control = newTextbox
+        layoutItem.SizeConstraintsType = DevExpress.XtraLayout.SizeConstraintsType.Custom
+        layoutItem.TextVisible = False
+        layoutItem.Control = newTextbox
         ' Lets the item grow from 150 to 160 pixels high, which leaves room for the 10-pixel top
         ' padding.
-        item2.ControlMaxSize = New Size(0, newTextbox.Height + 10)
-        item2.ControlMinSize = New Size(0, newTextbox.Height)
-        item2.Padding.Left = 20
-        item2.Padding.Right = 20
-        item2.Padding.Top = 10
+        layoutItem.ControlMaxSize = New Size(0, newTextbox.Height + 10)
+        layoutItem.ControlMinSize = New Size(0, newTextbox.Height)
+        layoutItem.Padding.Left = 20
+        layoutItem.Padding.Right = 20
+        layoutItem.Padding.Top = 10
 
         RaiseEvent Textbox_Added(uiTemp)
 
-        pnlRewrite.AddItem(item2)
+        pnlRewrite.AddItem(layoutItem)
 
         item = Nothing
         newTextbox = Nothing
@@ -223,8 +222,6 @@ Public Class uiRewrite
 #Region "Save Text Sub"
 
     Private Sub SaveText()
-        Dim TotalLength As Integer
-        Dim SafePack As String = ""
         Dim TempTextbox As RichTextBox
         Dim temp As Control
         Dim tempTextControl As RibbonPageTextControl
@@ -247,8 +244,6 @@ Public Class uiRewrite
         temp = Nothing
         paras = Nothing
 
-        TotalLength = Nothing
-        SafePack = Nothing
     End Sub
 
 #End Region
